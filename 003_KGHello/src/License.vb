@@ -45,7 +45,7 @@ KGFormat = data.KGFormat
         End Try
     End Function
 
-    Private Function setDataPath() As Boolean
+    Public Function setDataPath() As Boolean
         Try
             Dim instance As New DbCopy.DbCopyClass
             setDataPath = instance.setDataPath(DataPath)
@@ -147,7 +147,7 @@ Dim obj As Xml.Serialization.XmlSerializer
                 If System.IO.Directory.Exists(getConfigFolder()) = False Then
                     System.IO.Directory.CreateDirectory(getConfigFolder())
                 End If
-                oData.getDataPath()
+                oData.DataPath = oData.getDataPath()
             End If
         Catch excpt As Exception
             MessageBox.Show(excpt.Message)
