@@ -26,6 +26,25 @@ Public Class Setting : Inherits System.Windows.Forms.Form
 
 #End Region
 
+    ' 開いたときに、渡された設定を画面に表示する（btnSetting_Click の逆）
+    Private Sub Setting_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Select Case MyInfo.SaveFilePattern
+            Case 0 : rbShigai.Checked = True
+            Case 1 : rbShinai.Checked = True
+            Case 2 : rbJust1File.Checked = True
+        End Select
+        chkAppendColumnName.Checked = MyInfo.AppendColumnName
+        chkSaveFirstName.Checked = MyInfo.SaveFirstName
+        cmbOverwrite.SelectedIndex = If(MyInfo.Overwrite, 1, 0)
+        cmbSplitNumber.SelectedIndex = MyInfo.SplitFile
+        chkUseBootPass.Checked = MyInfo.UseBootPass
+        tbPassword.Text = MyInfo.BootPass
+        tbConfirmPassword.Text = MyInfo.BootPass
+        chkNoWarningDisplay.Checked = MyInfo.NoWarningDisplay
+        chkKGFormat.Checked = MyInfo.KGFormat
+        tbDataPath.Text = MyInfo.DataPath
+    End Sub
+
 
     Private Sub btnSetting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetting.Click
         If tbPassword.Text <> tbConfirmPassword.Text Then
