@@ -23,6 +23,8 @@ Public Class Privacy
         ' confirmation.
         chkConfirm.Checked = False
         Confirm = True
+        ' Ends ShowDialog as OK. Under Mono, a dialog ended by Hide alone leaves its owner disabled.
+        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub
 

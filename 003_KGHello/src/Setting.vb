@@ -78,6 +78,8 @@ Public Class Setting : Inherits System.Windows.Forms.Form
             MyInfo.KGFormat = chkKGFormat.Checked
             ' Trailing backslashes are removed, so "C:\Data\" becomes "C:\Data".
             MyInfo.DataPath = tbDataPath.Text.TrimEnd("\"c)
+            ' Ends ShowDialog as OK. Under Mono, a dialog ended by Hide alone leaves its owner disabled.
+            Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Hide()
         End If
 

@@ -63,6 +63,10 @@ Public Class HelloFormTests
 
     <Fact> Public Sub SearchWithoutDataFolderIsReported()
         Dim form As HelloForm = Start()
+        Dialogs.Answer(Sub() form.btnSetting.PerformClick(), Sub(f)
+                                                                 CType(f, Setting).tbDataPath.Text = ""
+                                                                 CType(f, Setting).btnSetting.PerformClick()
+                                                             End Sub)
         Dim caption As String = Nothing
         Search(form, "新宿", Sub(f)
                                caption = f.Text

@@ -17,6 +17,7 @@ Public Class SaveListTests
                                                               CType(f, Privacy).chkConfirm.Checked = True
                                                               CType(f, Privacy).btnOK.PerformClick()
                                                           End Sub, Dialogs.Reply(DialogResult.OK), Dialogs.Reply(DialogResult.OK))
+        Assert.True(form.Enabled)
     End Sub
 
     Private Function Lines(ByVal name As String) As String()
