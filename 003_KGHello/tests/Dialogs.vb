@@ -7,13 +7,21 @@ Public Module Dialogs
     Public Sub Answer(ByVal action As Action, ByVal ParamArray handlers() As Action(Of Form))
         Dim queue As New Queue(Of Action(Of Form))(handlers)
         Dim handled As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
+        Dim failures As New List(Of String)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    handled.RemoveWhere(Function(f) Not f.Visible)
                                    Dim shown As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not handled.Contains(f))
-                                   If shown Is Nothing OrElse queue.Count = 0 Then Return
+                                   If shown Is Nothing Then Return
                                    handled.Add(shown)
-                                   queue.Dequeue()(shown)
+                                   Try
+                                       If queue.Count = 0 Then Throw New InvalidOperationException("Unexpected dialog: " & shown.Text)
+                                       queue.Dequeue()(shown)
+                                   Catch ex As Exception
+                                       ' A failed or unexpected dialog is closed, so the test fails instead of hanging
+                                       failures.Add(ex.Message)
+                                       shown.DialogResult = DialogResult.Cancel
+                                   End Try
                                End Sub
         timer.Start()
         Try
@@ -21,6 +29,7 @@ Public Module Dialogs
         Finally
             timer.Dispose()
         End Try
+        Assert.Empty(failures)
         Assert.Equal(0, queue.Count)
     End Sub
 

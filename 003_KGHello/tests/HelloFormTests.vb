@@ -53,9 +53,7 @@ Public Class HelloFormTests
     End Sub
 
     <Fact> Public Sub SearchFindsRowsInTheEncryptedData()
-        MakeData(Work)
-        Call New DbCopy.DbCopyClass().setDataPath(Work)
-        Dim form As HelloForm = Start()
+        Dim form As HelloForm = StartOnData()
         Search(form, "新宿")
         Dim found As DataTable = CType(form.dgvResult.DataSource, DataTable)
         Assert.Equal({"山田", "佐藤"}, found.Rows.Cast(Of DataRow)().Select(Function(r) r("氏名")))

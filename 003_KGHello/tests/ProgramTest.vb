@@ -68,6 +68,13 @@ Public MustInherit Class ProgramTest
         Return form
     End Function
 
+    ''' <summary>Starts the main window on made-up data, found through the HKCU data folder.</summary>
+    Protected Function StartOnData(Optional ByVal extraRows As String = "") As HelloForm
+        MakeData(Work, extraRows)
+        Call New DbCopy.DbCopyClass().setDataPath(Work)
+        Return Start()
+    End Function
+
     Protected Sub Search(ByVal form As HelloForm, ByVal pattern As String, ByVal ParamArray replies() As Action(Of Form))
         form.tbPattern.Text = pattern
         Dialogs.Answer(Sub() form.btnSearch.PerformClick(), replies)

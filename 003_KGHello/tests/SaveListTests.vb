@@ -7,10 +7,8 @@ Public Class SaveListTests
 
     ''' <summary>Searches every row of the data and saves them as the settings say, confirming Privacy.</summary>
     Private Sub SaveAll(ByVal change As Action(Of UserInfo), Optional ByVal extraRows As String = "")
-        MakeData(Work, extraRows)
-        Call New DbCopy.DbCopyClass().setDataPath(Work)
         Settings(change)
-        Dim form As HelloForm = Start()
+        Dim form As HelloForm = StartOnData(extraRows)
         Search(form, ".")
         form.fbdSave.SelectedPath = Output
         Dialogs.Answer(Sub() form.btnSave.PerformClick(), Sub(f)
@@ -64,9 +62,7 @@ Public Class SaveListTests
     End Sub
 
     <Fact> Public Sub CancelledPrivacySavesNothing()
-        MakeData(Work)
-        Call New DbCopy.DbCopyClass().setDataPath(Work)
-        Dim form As HelloForm = Start()
+        Dim form As HelloForm = StartOnData()
         Search(form, ".")
         form.fbdSave.SelectedPath = Output
         Dialogs.Answer(Sub() form.btnSave.PerformClick(), Sub(f) CType(f, Privacy).btnCancel.PerformClick())
