@@ -139,10 +139,10 @@ Dim obj As Xml.Serialization.XmlSerializer
         Try
             oData.FileExists = System.IO.File.Exists(getConfigFolder() & "\" & sFileName)
             If oData.FileExists = True Then
-                Dim fs As New FileStream(getConfigFolder() & "\" & sFileName, FileMode.Open)
+                Using fs As New FileStream(getConfigFolder() & "\" & sFileName, FileMode.Open)
 
-                oData.setData(obj.Deserialize(fs))
-                fs.Close()
+                    oData.setData(obj.Deserialize(fs))
+                End Using
             Else
                 If System.IO.Directory.Exists(getConfigFolder()) = False Then
                     System.IO.Directory.CreateDirectory(getConfigFolder())
@@ -224,7 +224,7 @@ Class concat
         Dim builder As New System.Text.StringBuilder()
         Dim arg As Object
         For Each arg In args
-            builder.Append(CStr(arg))
+            builder.Append(System.Convert.ToString(arg))
         Next
 
         Invoke = builder.ToString()
@@ -249,7 +249,7 @@ Class to_char
         Dim builder As New System.Text.StringBuilder()
 
         Invoke = System.DBNull.Value
-        If args.Length = 2 Then
+        If args.Length = 2 AndAlso Not IsDBNull(args(0)) AndAlso Not IsDBNull(args(1)) Then
             ' args(1) is a .NET composite format and args(0) the number, e.g. to_char(5,
             ' '{0:D3}') gives "005". CInt rounds halves to even, so 2.5 becomes 2.
             builder.AppendFormat(CStr(args(1)), CInt(args(0)))

@@ -76,8 +76,10 @@ Public Class Setting : Inherits System.Windows.Forms.Form
             MyInfo.BootPass = tbPassword.Text & ""
             MyInfo.NoWarningDisplay = chkNoWarningDisplay.Checked
             MyInfo.KGFormat = chkKGFormat.Checked
-            ' Trailing backslashes are removed, so "C:\Data\" becomes "C:\Data".
+            ' Trailing backslashes are removed, so "C:\Data\" becomes "C:\Data". A drive root keeps
+            ' one, since "C:" alone names the current folder on that drive.
             MyInfo.DataPath = tbDataPath.Text.TrimEnd("\"c)
+            If MyInfo.DataPath.EndsWith(":") Then MyInfo.DataPath &= "\"
             ' Ends ShowDialog as OK. Under Mono, a dialog ended by Hide alone leaves its owner disabled.
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Hide()
@@ -92,7 +94,8 @@ Public Class Setting : Inherits System.Windows.Forms.Form
 
     'ファイルが保存されているフォルダのパスを選択する
     Private Sub btnFindFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFindFolder.Click
-        tbDataPath.Text = getPath(MyInfo.DataPath)
+        Dim selected As String = getPath(MyInfo.DataPath)
+        If selected <> "" Then tbDataPath.Text = selected
 
     End Sub
     Private Function getPath(ByVal folder As String) As String
@@ -115,13 +118,14 @@ Public Class Setting : Inherits System.Windows.Forms.Form
                         ret = .SelectedPath
                     End If
                 Else
-                    ' A cancel or an error returns "", and the caller writes that into tbDataPath.
+                    ' A cancel or an error returns "", and the caller then leaves tbDataPath as it is.
                     ret = ""
                 End If
             End With
         Catch ex As Exception
             ret = ""
         End Try
+        fbForm.Dispose()
         Return ret
 
     End Function

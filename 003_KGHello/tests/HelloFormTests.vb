@@ -39,6 +39,19 @@ Public Class HelloFormTests
                                                              End Sub)
     End Sub
 
+    <Fact> Public Sub DataPathSurvivesACancelledFolderPickerAndKeepsADriveRoot()
+        Dim form As HelloForm = Start()
+        Dialogs.Answer(Sub() form.btnSetting.PerformClick(), Sub(f)
+                                                                 Dim dlg As Setting = CType(f, Setting)
+                                                                 dlg.tbDataPath.Text = Work
+                                                                 Dialogs.Answer(Sub() dlg.btnFindFolder.PerformClick(), Dialogs.Reply(DialogResult.Cancel))
+                                                                 Assert.Equal(Work, dlg.tbDataPath.Text)
+                                                                 dlg.tbDataPath.Text = "C:\"
+                                                                 dlg.btnSetting.PerformClick()
+                                                             End Sub)
+        Assert.Equal("C:\", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\SyvoFen\KG-Hello", "DataPath", Nothing))
+    End Sub
+
     <Fact> Public Sub RegistrationKeyIsRefused()
         Dim form As HelloForm = Start()
         Dim refused As String = Nothing
