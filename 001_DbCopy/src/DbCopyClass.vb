@@ -393,13 +393,15 @@ Public Class DbCopyClass
                                         "恐れ入りますが別のフォルダを指定してください。", "申し訳ございません", _
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                                         MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
-                        Return getPath(folder)
+                        Return getPath(folder, isSource)
                     End If
                     destinDir = .SelectedPath
                 End If
             End With
         Catch ex As Exception
             destinDir = ""
+        Finally
+            fbd.Dispose()
         End Try
         Return destinDir
     End Function
@@ -446,8 +448,8 @@ Public Class DbCopyClass
     End Function
 
     ''' <summary>
-    ''' Sums only the files directly in dir, not those in subfolders. Returns 0 if the folder cannot
-    ''' be read.
+    ''' Sums the files in dir and in all its subfolders, as CopyDir copies them. Returns 0 if the
+    ''' folder cannot be read.
     ''' </summary>
     Public Function getDirectorySize(ByVal dir As String) As Long
 
@@ -457,7 +459,7 @@ Public Class DbCopyClass
 
         Try
             Dim fi As System.IO.FileInfo
-            For Each fi In di.GetFiles()
+            For Each fi In di.GetFiles("*", System.IO.SearchOption.AllDirectories)
                 tmp = tmp + fi.Length
             Next
 
@@ -502,6 +504,7 @@ Public Class DbCopyClass
             End If
 
 HKLM:
+            If regkey IsNot Nothing Then regkey.Close()
             regkey = Registry.LocalMachine.OpenSubKey(REGKEY_PATH, False)
 found:
         Catch ex As Exception
@@ -534,6 +537,8 @@ direct:
             Catch ex2 As Exception
                 getRegStr = Nothing
             End Try
+        Finally
+            If regkey IsNot Nothing Then regkey.Close()
         End Try
 
     End Function

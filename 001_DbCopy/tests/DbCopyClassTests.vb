@@ -126,10 +126,10 @@ Public Class DbCopyClassTests
         Assert.Equal(fromHklm, installer.getDataPath(App))
     End Sub
 
-    <Fact> Public Sub DirectorySizeCountsOnlyTheFilesDirectlyInTheFolder()
+    <Fact> Public Sub DirectorySizeCountsTheFilesInSubfoldersToo()
         File.WriteAllBytes(Path.Combine(App, "a.bin"), New Byte(9) {})
         File.WriteAllBytes(Path.Combine(App, "upd", "b.bin"), New Byte(99) {})
         Dim exe As Long = New FileInfo(Path.Combine(App, "USBKeyInstaller.exe")).Length
-        Assert.Equal(10 + exe, New DbCopy.DbCopyClass().getDirectorySize(App))
+        Assert.Equal(10 + 100 + exe, New DbCopy.DbCopyClass().getDirectorySize(App))
     End Sub
 End Class

@@ -66,6 +66,7 @@ Public Class dbCommon
                 'データベース接続を開始する
                 conn.Open()
                 'コマンドを生成する
+                cmd.Dispose()
                 cmd = conn.CreateCommand
                 resultIsSuccess = True
 
