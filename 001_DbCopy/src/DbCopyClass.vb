@@ -18,7 +18,7 @@ Public Class DbCopyClass
     Const OLD_TEL_DATA_DIR As String = "\data"
     Const REGKEY_PATH As String = "SOFTWARE\SyvoFen\KG-Hello"
 
-    Dim al As ArrayList
+    Dim copyArgs As ArrayList
     Dim dest As String
 
     Public Sub New()
@@ -49,10 +49,10 @@ Public Class DbCopyClass
         t.SetApartmentState(System.Threading.ApartmentState.STA)
         ' copyTelData() reads this list by position: 0 is the source data folder, 1 the install
         ' folder, 2 the copy flag.
-        al = New ArrayList
-        al.Add(SourceDir & TEL_DATA_DIR)
-        al.Add(InstallDir)
-        al.Add(DoCopyData)
+        copyArgs = New ArrayList
+        copyArgs.Add(SourceDir & TEL_DATA_DIR)
+        copyArgs.Add(InstallDir)
+        copyArgs.Add(DoCopyData)
         t.Start()
 
         '初期のtora3.iniをコピー
@@ -77,7 +77,7 @@ Public Class DbCopyClass
         ' one.
         If toDir = "" Then
             '失敗した場合
-            DoCopyData = 0
+            DoCopyData = "0"
             toDir = SourceDir & TEL_DATA_DIR
             If Not Directory.Exists(toDir) Then
                 toDir = SourceDir & OLD_TEL_DATA_DIR
@@ -95,7 +95,7 @@ Public Class DbCopyClass
             InstallDir & "\" & FIRST_DATA_DIR_FILE, False, System.Text.Encoding.GetEncoding(932))
         ' One tab-separated line holding copy flag, install folder and data folder, e.g.
         ' "1<TAB>C:\App<TAB>E:\電話帳データ". Readers index it as 0, 1 and 2 in this order.
-        sw.WriteLine(DoCopyData.ToString & vbTab & InstallDir & vbTab & toDir)
+        sw.WriteLine(DoCopyData & vbTab & InstallDir & vbTab & toDir)
         sw.Close()
 
         MessageBox.Show("「顧客激増 ハロー検索」のインストールを終了してから USBキーのインストールに移ります。" & vbNewLine & _
@@ -162,15 +162,15 @@ Public Class DbCopyClass
 
         If IO.File.Exists(InstallDir & "\.db.dir") Then
             Try
-                Dim dts() As String = getInstallDataFromFile(InstallDir)
+                Dim installData() As String = getInstallDataFromFile(InstallDir)
                 ' Only data this installer copied (flag "1") is offered for deletion. Data used in
                 ' place on the source is left alone.
-                If dts(0) = "1" Then
-                    If Directory.Exists(dts(2)) Then
+                If installData(0) = "1" Then
+                    If Directory.Exists(installData(2)) Then
                         If MessageBox.Show("電話帳データを削除しますか？", "操作の確認", _
                                             MessageBoxButtons.YesNo, MessageBoxIcon.Question, _
                                             MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
-                            Directory.Delete(dts(2), True)
+                            Directory.Delete(installData(2), True)
                         End If
                     End If
                 End If
@@ -212,11 +212,11 @@ Public Class DbCopyClass
     End Sub
 
     ''' <summary>
-    ''' Thread entry point. It takes its arguments from al and leaves the result in dest, since a
-    ''' thread start cannot pass or return them.
+    ''' Thread entry point. It takes its arguments from copyArgs and leaves the result in dest,
+    ''' since a thread start cannot pass or return them.
     ''' </summary>
     Public Sub copyTelData()
-        dest = copyTelData(al.Item(0), al.Item(1), al.Item(2))
+        dest = copyTelData(copyArgs.Item(0), copyArgs.Item(1), copyArgs.Item(2))
     End Sub
 
     ''' <summary>
@@ -226,7 +226,7 @@ Public Class DbCopyClass
     Public Function copyTelData(ByVal SourceDir As String, ByVal InstallDir As String, Optional ByVal DoCopyData As String = "1") As String
         Dim toDir As String = ""     '最終的な場所
         Dim retry As Boolean = True
-        Dim setupDestinDirStr As Boolean = False
+        Dim destinDirIsSet As Boolean = False
         Dim destinDir As String = ""
 
         '初回のみデータコピーのメッセージを表示
@@ -265,7 +265,7 @@ Public Class DbCopyClass
                                 ' Reached only when the source's file total is below the free
                                 ' space on the destination drive. Otherwise the user is asked for
                                 ' another drive and the loop repeats.
-                                setupDestinDirStr = True
+                                destinDirIsSet = True
                             Else
                                 MessageBox.Show("コピー先の空き容量が不足しています。他のドライブを指定してください。", "操作の確認", _
                                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
@@ -280,7 +280,7 @@ Public Class DbCopyClass
             End While
         End If
 
-        If setupDestinDirStr Then
+        If destinDirIsSet Then
             retry = True
 
             If Not Directory.Exists(destinDir & TEL_DATA_DIR) Then
@@ -455,15 +455,15 @@ Public Class DbCopyClass
 
         Dim di As New System.IO.DirectoryInfo(dir)
         getDirectorySize = 0
-        Dim tmp As Long = 0
+        Dim total As Long = 0
 
         Try
             Dim fi As System.IO.FileInfo
             For Each fi In di.GetFiles("*", System.IO.SearchOption.AllDirectories)
-                tmp = tmp + fi.Length
+                total = total + fi.Length
             Next
 
-            getDirectorySize = tmp
+            getDirectorySize = total
         Catch
         End Try
     End Function
@@ -520,10 +520,10 @@ dataget:
             If dir <> "" Then
                 dir = dir.TrimEnd("\")
                 'インストールディレクトリのファイルにあったら $1=InstallPath , $2=DataPath
-                Dim dts() As String = getInstallDataFromFile(dir)
+                Dim installData() As String = getInstallDataFromFile(dir)
                 Select Case key
-                    Case "InstallPath" : Return dts(1)
-                    Case "DataPath" : Return dts(2)
+                    Case "InstallPath" : Return installData(1)
+                    Case "DataPath" : Return installData(2)
                     Case Else : Return Nothing
                 End Select
             Else
@@ -552,9 +552,9 @@ direct:
             Dim regkey As RegistryKey = Registry.CurrentUser.CreateSubKey(REGKEY_PATH)
             regkey.SetValue("DataPath", dir)
             regkey.Close()
-            Return 1
+            Return True
         Catch ex As Exception
-            Return 0
+            Return False
         End Try
     End Function
 
