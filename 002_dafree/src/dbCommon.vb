@@ -187,12 +187,10 @@ Public Class dbCommon
     '
     Public Function getConnectionStringSQLite(ByVal db_path As String, Optional ByVal code_pref As Integer = 0) As String
         'データベース接続文字列の生成を行う
-        Dim connstr As String
         'データベース接続文字列を記録するStringBuilderを生成
         Dim sb As New Text.StringBuilder
         'パスワード設定処理
         Dim password As String = ""
-        connstr = ""
         '
         getPasswordForDB(password)
         'ファイル名、ファイル名の拡張子、ファイルパス、を取得する
@@ -201,8 +199,7 @@ Public Class dbCommon
         Else
             sb.AppendFormat("Data Source={0}\{1:0#}.db", db_path, code_pref)
         End If
-        connstr = sb.AppendFormat("; Password={0}", password).ToString
-        Return connstr
+        Return sb.AppendFormat("; Password={0}", password).ToString
     End Function
     Public Function getLimit(ByRef limit As UInteger) As Integer
         limit = 1000000UI
