@@ -10,22 +10,18 @@ Imports System.IO
 ''' </summary>
 <XmlRoot("UserInfo")> _
 Public Class UserInfo
-''' <summary>
-''' Copies only the persisted fields from a freshly deserialized instance. FileExists,
-''' OldDataPath, UseBootPass and BootPass keep their current values.
-''' </summary>
-Public Sub setData(ByVal data As UserInfo)
-SaveFilePattern = data.SaveFilePattern
-AppendColumnName = data.AppendColumnName
-SaveFirstName = data.SaveFirstName
-
-Overwrite = data.Overwrite
-
-SplitFile = data.SplitFile
-
-NoWarningDisplay = data.NoWarningDisplay
-
-KGFormat = data.KGFormat
+    ''' <summary>
+    ''' Copies only the persisted fields from a freshly deserialized instance. FileExists,
+    ''' OldDataPath, UseBootPass and BootPass keep their current values.
+    ''' </summary>
+    Public Sub setData(ByVal data As UserInfo)
+        SaveFilePattern = data.SaveFilePattern
+        AppendColumnName = data.AppendColumnName
+        SaveFirstName = data.SaveFirstName
+        Overwrite = data.Overwrite
+        SplitFile = data.SplitFile
+        NoWarningDisplay = data.NoWarningDisplay
+        KGFormat = data.KGFormat
 
         ' DataPath is never read from the file. It is looked up again on every load.
         DataPath = getDataPath()
@@ -93,23 +89,23 @@ End Class
 Public Class ManipulateUserInfo
 
 
-''' <summary>
-''' Despite the extension, the file contents are XML.
-''' </summary>
-Private sFileName As String = ".target.bin"
+    ''' <summary>
+    ''' Despite the extension, the file contents are XML.
+    ''' </summary>
+    Private sFileName As String = ".target.bin"
 
 
-Public Sub New()
+    Public Sub New()
 
-End Sub
+    End Sub
 
-Public Sub New(ByRef data As Object, ByVal type As System.Type, Optional ByVal filename As String = "")
-loadUserInfoFromFile(data, type, filename)
-End Sub
+    Public Sub New(ByRef data As Object, ByVal type As System.Type, Optional ByVal filename As String = "")
+        loadUserInfoFromFile(data, type, filename)
+    End Sub
 
-Public oData As Object
-Private tType As Type
-Public Sub loadUserInfoFromFile(ByRef data As Object, ByVal type As System.Type, Optional ByVal filename As String = "")
+    Public oData As Object
+    Private tType As Type
+    Public Sub loadUserInfoFromFile(ByRef data As Object, ByVal type As System.Type, Optional ByVal filename As String = "")
 
         ' An empty name keeps the current file name.
         If filename <> "" Then
@@ -122,10 +118,10 @@ Public Sub loadUserInfoFromFile(ByRef data As Object, ByVal type As System.Type,
 
         loadUserInfoFromFile()
 
-End Sub
+    End Sub
 
-Private Sub loadUserInfoFromFile()
-Dim obj As Xml.Serialization.XmlSerializer
+    Private Sub loadUserInfoFromFile()
+        Dim obj As Xml.Serialization.XmlSerializer
         ' If the serializer cannot be built, this waits 2 seconds and calls itself again, with
         ' no retry limit.
         Try

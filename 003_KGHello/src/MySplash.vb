@@ -18,12 +18,12 @@ Public NotInheritable Class MySplash
         '       1      Minor
         '       2      Build
         '       3      Revision
-            Version.Text = System.String.Format(Version.Text, _
-                My.Application.Info.Version.Major, _
-                My.Application.Info.Version.Minor, _
-                My.Application.Info.Version.Build, _
-                My.Application.Info.Version.Revision _
-                )
+        Version.Text = System.String.Format(Version.Text, _
+            My.Application.Info.Version.Major, _
+            My.Application.Info.Version.Minor, _
+            My.Application.Info.Version.Build, _
+            My.Application.Info.Version.Revision _
+            )
         '
         ' Copyright info is obtained from the AssemblyCopyright property.
         Me.Copyright.Text = My.Application.Info.Copyright
