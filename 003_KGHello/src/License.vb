@@ -121,11 +121,11 @@ Public Class ManipulateUserInfo
     End Sub
 
     Private Sub loadUserInfoFromFile()
-        Dim obj As Xml.Serialization.XmlSerializer
+        Dim serializer As Xml.Serialization.XmlSerializer
         ' If the serializer cannot be built, this waits 2 seconds and calls itself again, with
         ' no retry limit.
         Try
-            obj = New Xml.Serialization.XmlSerializer(tType)
+            serializer = New Xml.Serialization.XmlSerializer(tType)
         Catch e As Exception
             Threading.Thread.Sleep(2000)
             loadUserInfoFromFile()
@@ -137,7 +137,7 @@ Public Class ManipulateUserInfo
             If oData.FileExists = True Then
                 Using fs As New FileStream(getConfigFolder() & "\" & sFileName, FileMode.Open)
 
-                    oData.setData(obj.Deserialize(fs))
+                    oData.setData(serializer.Deserialize(fs))
                 End Using
             Else
                 If System.IO.Directory.Exists(getConfigFolder()) = False Then
@@ -157,7 +157,7 @@ Public Class ManipulateUserInfo
 
         ' tType is set only by loadUserInfoFromFile, so a load must come first. This line is
         ' outside the Try, so its exceptions reach the caller.
-        Dim obj As New Xml.Serialization.XmlSerializer(tType)
+        Dim serializer As New Xml.Serialization.XmlSerializer(tType)
 
         BeforeSaveLicenseInfoToFile()
 
@@ -170,7 +170,7 @@ Public Class ManipulateUserInfo
             End If
             Dim fs As New FileStream(getConfigFolder() & "\" & sFileName, FileMode.Create)
 
-            obj.Serialize(fs, oData)
+            serializer.Serialize(fs, oData)
             fs.Close()
 
             System.IO.File.SetAttributes(getConfigFolder() & "\" & sFileName, System.IO.FileAttributes.Hidden)
@@ -297,8 +297,8 @@ Class regexp_search
             '１番目の引数の文字列の中で、２番目の正規表現にマッチしたものの
             ' ３番目の引数番号のグループの文字列を返す
             Dim match As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match( _
-                (System.Convert.ToString(args(0))), _
-                (System.Convert.ToString(args(1))))
+                System.Convert.ToString(args(0)), _
+                System.Convert.ToString(args(1)))
 
             ' Group 0 is the whole match. An unmatched or nonexistent group gives NULL, e.g.
             ' regexp_search('03-1234-5678', '(\d+)-(\d+)', 2) gives "1234".

@@ -1,6 +1,6 @@
 Public NotInheritable Class MySplash
 
-    Private Sub SplashScreen1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub MySplash_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' All assemblies have a title. This may come from the AssemblyTitle
         ' attribute or be derived from the assembly's filename.
         If My.Application.Info.Title <> "" Then

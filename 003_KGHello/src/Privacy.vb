@@ -2,7 +2,7 @@ Public Class Privacy
     ''' <summary>
     ''' Read by the caller after the form hides; only OK sets it to True.
     ''' </summary>
-    Public [Confirm] As Boolean = False
+    Public Confirm As Boolean = False
 
     Public Sub New()
 

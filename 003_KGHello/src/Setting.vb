@@ -146,9 +146,9 @@ Public Class Setting : Inherits System.Windows.Forms.Form
 
     Private Sub btnCopyTelData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopyTelData.Click
         Dim result As String
-        Dim shadow As New DbCopy.DbCopyClass
+        Dim copier As New DbCopy.DbCopyClass
 
-        result = shadow.copyTelData(tbDataPath.Text, System.IO.Path.GetDirectoryName(Application.ExecutablePath), "1")
+        result = copier.copyTelData(tbDataPath.Text, System.IO.Path.GetDirectoryName(Application.ExecutablePath), "1")
 
         ' An empty result means the copy did not complete, so the path is left unchanged.
         If result <> "" Then
