@@ -137,7 +137,7 @@ Public Class DbCopyClass
 
         Try
             ' Errors are swallowed here, so rollback runs whether or not Install got this far.
-            File.Delete(InstallDir & "\.db.dir")
+            File.Delete(InstallDir & "\" & FIRST_DATA_DIR_FILE)
             File.Delete(InstallDir & "\upd\tora3.ini")
         Catch ex As Exception
         End Try
@@ -160,7 +160,7 @@ Public Class DbCopyClass
 
         InstallDir = InstallDir.TrimEnd("\")
 
-        If IO.File.Exists(InstallDir & "\.db.dir") Then
+        If IO.File.Exists(InstallDir & "\" & FIRST_DATA_DIR_FILE) Then
             Try
                 Dim installData() As String = getInstallDataFromFile(InstallDir)
                 ' Only data this installer copied (flag "1") is offered for deletion. Data used in
@@ -174,7 +174,7 @@ Public Class DbCopyClass
                         End If
                     End If
                 End If
-                File.Delete(InstallDir & "\.db.dir")
+                File.Delete(InstallDir & "\" & FIRST_DATA_DIR_FILE)
                 File.Delete(InstallDir & "\KG-Hello.exe")
                 File.Delete(InstallDir & "\upd\tora3.ini")
 
